@@ -1,12 +1,13 @@
 using System.Windows.Forms;
 using System.Runtime.CompilerServices;
+using System.Runtime.InteropServices.ComTypes;
 
 namespace selvorix {
 	/// <summary>
 	/// Exposes the events of a UserAgent session as .NET events and hands each one to the owner
-	/// form's UI thread when it arrives on another thread. The session, owner and fire* fields are
-	/// set elsewhere in the class. Every session_On* handler dereferences owner, so owner must be
-	/// set before the session raises anything.
+	/// form's UI thread when it arrives on another thread. The constructor sets the session, owner and
+	/// fire* fields before it advises the session, so owner is set before any session_On*
+	/// handler dereferences it.
 	/// </summary>
 	public class UserAgentProxy {
 		/// <summary>
@@ -61,6 +62,55 @@ namespace selvorix {
 		public   event TxResponse OnTxResponse{  [MethodImpl(MethodImplOptions.Synchronized)] add{txResponseHandlers += value;} [MethodImpl(MethodImplOptions.Synchronized)] remove{txResponseHandlers -= value;}}
 
 		
+
+		/// <summary>
+		/// Points each fire* delegate at its do* method and hands the session's callbacks to the
+		/// session_On* handlers through a sink helper advised on the session's connection point.
+		/// </summary>
+		public UserAgentProxy(UserAgent session, Form owner){
+			this.session = session;
+			this.owner = owner;
+			fireTypingIndication = doTypingIndication;
+			fireMessageFailed = doMessageFailed;
+			fireMessageSent = doMessageSent;
+			fireMessageReceived = doMessageReceived;
+			fireRegistrationFailed = doRegistrationFailed;
+			fireRegistered = doRegistered;
+			fireUnregistered = doUnregistered;
+			fireDtmf = doDtmf;
+			fireTerminated = doTerminated;
+			fireConnected = doConnected;
+			fireIncomingCall = doIncomingCall;
+			fireIncomingCallRingingStart = doIncomingRingingCallStart;
+			fireIncomingCallRingingStop = doIncomingRingingCallStop;
+			fireRxRequest = doRxRequest;
+			fireRxResponse = doRxResponse;
+			fireTxRequest = doTxRequest;
+			fireTxResponse = doTxResponse;
+
+			_IUserAgentEvents_SinkHelper sink = new _IUserAgentEvents_SinkHelper();
+			sink.m_OnTypingIndicationDelegate = session_OnTypingIndication;
+			sink.m_OnMessageFailedDelegate = session_OnMessageFailed;
+			sink.m_OnMessageSentDelegate = session_OnMessageSent;
+			sink.m_OnMessageReceivedDelegate = session_OnMessageReceived;
+			sink.m_OnRegistrationFailedDelegate = session_OnRegistrationFailed;
+			sink.m_OnRegisteredDelegate = session_OnRegistered;
+			sink.m_OnUnregisteredDelegate = session_OnUnregistered;
+			sink.m_OnDtmfDelegate = session_OnDtmf;
+			sink.m_OnTerminatedDelegate = session_OnTerminated;
+			sink.m_OnConnectedDelegate = session_OnConnected;
+			sink.m_OnIncomingCallDelegate = session_OnIncomingCall;
+			sink.m_OnIncomingCallRingingStartDelegate = session_OnIncomingCallRingingStart;
+			sink.m_OnIncomingCallRingingStopDelegate = session_OnIncomingCallRingingStop;
+			sink.m_OnRxRequestDelegate = session_OnRxRequest;
+			sink.m_OnRxResponseDelegate = session_OnRxResponse;
+			sink.m_OnTxRequestDelegate = session_OnTxRequest;
+			sink.m_OnTxResponseDelegate = session_OnTxResponse;
+			System.Guid iid = typeof(_IUserAgentEvents).GUID;
+			IConnectionPoint connectionPoint;
+			((IConnectionPointContainer)session).FindConnectionPoint(ref iid, out connectionPoint);
+			connectionPoint.Advise(sink, out sink.m_dwCookie);
+		}
 
 		#region Event Handlers
 

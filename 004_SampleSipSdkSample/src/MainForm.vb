@@ -105,6 +105,7 @@ Public Class MainForm
 
     Private Sub btnDnd_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles btnDnd.CheckedChanged
         Dim code As Integer = IIf(Me.btnDnd.Checked, 486, 0)
+        Me.proxy.CallMaker.DndCode = code
     End Sub
 
     Private Sub btnForward_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnForward.Click

@@ -17,6 +17,12 @@ Partial Public Class PagerForm
 		Me.remoteUri = remoteUri
 		Me.btnSend.Enabled = True
 		pagers.Add(remoteUri, Me)
+		Dim userAgent As New selvorix.UserAgentProxy(proxy.GetOcx(), Me)
+		AddHandler userAgent.OnDtmf, AddressOf userAgent_OnDtmf
+		AddHandler userAgent.OnMessageFailed, AddressOf userAgent_OnMessageFailed
+		AddHandler userAgent.OnMessageReceived, AddressOf userAgent_OnMessageReceived
+		AddHandler userAgent.OnMessageSent, AddressOf userAgent_OnMessageSent
+		AddHandler userAgent.OnTypingIndication, AddressOf userAgent_OnTypingIndication
 	End Sub
 
 	Private Sub addMessage(ByVal remoteUri As String, ByVal body As String, ByVal prefix As String)
@@ -62,8 +68,8 @@ Partial Public Class PagerForm
 			form = New PagerForm(proxy, remoteUri)
 			created = True
 		End If
-		' Modal: returns only after the form is hidden.
-		form.ShowDialog()
+		' Modeless: returns at once, and the open form shows what arrives for it.
+		form.Show()
 		Return form
 	End Function
 	''' <summary>
