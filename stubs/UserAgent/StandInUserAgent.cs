@@ -51,20 +51,14 @@ namespace selvorix.StandIn
         public void AddTransport(Transport transport, int port)
         {
             CheckPort(port);
-            Socket socket = transport == Transport.Tcp
-                ? new Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
-                : new Socket(AddressFamily.InterNetwork, SocketType.Dgram, ProtocolType.Udp);
             try
             {
-                socket.Bind(new IPEndPoint(IPAddress.Loopback, port));
-                if (transport == Transport.Tcp) socket.Listen(16);
+                transports.Add(Bind(transport, port));
             }
             catch (SocketException)
             {
-                socket.Close();
                 throw Fail("port " + port + " is in use");
             }
-            transports.Add(socket);
         }
 
         /// <summary>
@@ -79,11 +73,7 @@ namespace selvorix.StandIn
                 var trial = new List<Socket>();
                 try
                 {
-                    for (int i = 0; i < count; i++)
-                    {
-                        trial.Add(new Socket(AddressFamily.InterNetwork, SocketType.Dgram, ProtocolType.Udp));
-                        trial[i].Bind(new IPEndPoint(IPAddress.Loopback, port + i));
-                    }
+                    for (int i = 0; i < count; i++) trial.Add(Bind(Transport.Udp, port + i));
                     return port;
                 }
                 catch (SocketException)
@@ -174,6 +164,28 @@ namespace selvorix.StandIn
         private void Raise(Action<_IUserAgentEvents> callback)
         {
             Raise(callback, SynchronizationContext.Current);
+        }
+
+        /// <summary>
+        /// A socket bound to the port on this machine, which no other socket shares.
+        /// </summary>
+        private static Socket Bind(Transport transport, int port)
+        {
+            Socket socket = transport == Transport.Tcp
+                ? new Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
+                : new Socket(AddressFamily.InterNetwork, SocketType.Dgram, ProtocolType.Udp);
+            try
+            {
+                socket.ExclusiveAddressUse = true;
+                socket.Bind(new IPEndPoint(IPAddress.Loopback, port));
+                if (transport == Transport.Tcp) socket.Listen(16);
+                return socket;
+            }
+            catch (SocketException)
+            {
+                socket.Close();
+                throw;
+            }
         }
 
         private COMException Fail(string reason, [CallerMemberName] string call = null)
