@@ -88,13 +88,9 @@ Public Class MainFormTests
     <Fact>
     Public Sub AnswersOrDeclinesAnIncomingCall()
         Using p As New Phone()
-            p.Register("carol")
+            Assert.True(p.CallMyself("carol").Shown)
             Dim codes As New List(Of Integer)
             AddHandler p.Form.proxy.OnTerminated, Sub(sender, e) codes.Add(e.code)
-            Dim yes As Prompt = Phone.Answer("Incoming call", "Yes")
-            p.Dial("carol")
-            Phone.PumpUntil(Function() p.Rows().Count(Function(r) r.EndsWith("|Connected")) = 2)
-            Assert.True(yes.Shown)
             Assert.Equal(2, p.Rows().Count(Function(r) r.StartsWith("sip:carol@127.0.0.1:") AndAlso r.EndsWith("|Connected")))
             p.SelectRow(0)
             p.Click("btnHangup")
@@ -147,10 +143,7 @@ Public Class MainFormTests
     <Fact>
     Public Sub SendsDtmfFromTheKeypad()
         Using p As New Phone()
-            p.Register("erin")
-            Phone.Answer("Incoming call", "Yes")
-            p.Dial("erin")
-            Phone.PumpUntil(Function() p.Rows().Count(Function(r) r.EndsWith("|Connected")) = 2)
+            p.CallMyself("erin")
             p.SelectRow(0)
             Dim keys As String() = {"btn1", "btn2", "btn3", "btnA", "btn4", "btn5", "btn6", "btnB", "btn7", "btn8", "btn9", "btnC", "btnStar", "btn0", "btnPound", "btnD"}
             For i As Integer = 0 To keys.Length - 1
@@ -193,6 +186,21 @@ Public Class MainFormTests
             Phone.PumpUntil(Function() Phone.Said(pager, "Received").Length = 2)
             Assert.True(pager.Visible)
             Assert.Equal("are you there?", Phone.Said(pager, "Received")(1))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ShowsTheMessageThatTheSdkRefusesInAPagerError()
+        Using p As New Phone()
+            p.Online()
+            p.Click("btnPager")
+            Dim pager As Form = Phone.Pager("sip:@localhost")
+            Dim send As Button = Phone.FindIn(Of Button)(pager, Function(b) b.Name = "btnSend")
+            Phone.FindIn(Of TextBox)(pager, Function(t) t.Name = "outgoingMessage").Text = "hi"
+            Dim box As Prompt = Phone.Answer("Pager error", "OK")
+            send.PerformClick()
+            Assert.Equal("invalid URI 'sip:@localhost'", box.Message)
+            Assert.True(send.Enabled)
         End Using
     End Sub
 
@@ -334,10 +342,7 @@ Public Class MainFormTests
     <Fact>
     Public Sub MetersTheSelectedCall()
         Using p As New Phone()
-            p.Register("judy")
-            Phone.Answer("Incoming call", "Yes")
-            p.Dial("judy")
-            Phone.PumpUntil(Function() p.Rows().Count(Function(r) r.EndsWith("|Connected")) = 2)
+            p.CallMyself("judy")
             p.SelectRow(0)
             Phone.PumpUntil(Function() p.Levels() <> "0 0")
             Dim talking As String = p.Levels()

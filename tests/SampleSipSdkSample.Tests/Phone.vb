@@ -126,6 +126,18 @@ Friend Class Phone
     End Sub
 
     ''' <summary>
+    ''' Registers the user ID and dials it, answers Yes to the call that rings back, and waits for
+    ''' both legs to connect.
+    ''' </summary>
+    Public Function CallMyself(ByVal user As String) As Prompt
+        Register(user)
+        Dim yes As Prompt = Answer("Incoming call", "Yes")
+        Dial(user)
+        PumpUntil(Function() Rows().Count(Function(r) r.EndsWith("|Connected")) = 2)
+        Return yes
+    End Function
+
+    ''' <summary>
     ''' Answers the next window titled title: does what the test asks in it, then clicks the
     ''' button with that text, from a Windows Forms timer, so that it runs inside the modal loop.
     ''' </summary>
