@@ -18,6 +18,7 @@ namespace selvorix.StandIn
             public string Contact;
             public Call Peer;
             public bool Ringing;
+            public bool Ended;
             public bool Held;
             public bool MicMuted;
             public bool SpkMuted;
@@ -67,7 +68,7 @@ namespace selvorix.StandIn
             var call = new Call { Id = ++lastCallId, RemoteUri = uri, Contact = uri };
             if (uri != registered)
             {
-                calls.Add(call.Id, call);
+                lock (calls) calls.Add(call.Id, call);
                 Raise(sink => sink.OnConnected(call.Id, uri, uri));
             }
             else if (DndCode != 0)
@@ -80,8 +81,11 @@ namespace selvorix.StandIn
                 call.Contact = LocalContact;
                 var leg = new Call { Id = ++lastCallId, RemoteUri = registered, Contact = LocalContact, Peer = call, Ringing = true };
                 call.Peer = leg;
-                calls.Add(call.Id, call);
-                calls.Add(leg.Id, leg);
+                lock (calls)
+                {
+                    calls.Add(call.Id, call);
+                    calls.Add(leg.Id, leg);
+                }
                 Raise(sink => sink.OnIncomingCall(leg.Id, leg.RemoteUri, uri, leg.Contact));
             }
             return call.Id;
@@ -232,7 +236,8 @@ namespace selvorix.StandIn
         {
             CheckStarted(caller);
             Call call;
-            if (!calls.TryGetValue(callId, out call)) throw Fail("no call " + callId, caller);
+            lock (calls) calls.TryGetValue(callId, out call);
+            if (call == null) throw Fail("no call " + callId, caller);
             return call;
         }
 
@@ -252,16 +257,21 @@ namespace selvorix.StandIn
         }
 
         /// <summary>
-        /// Ends the call and its other leg.
+        /// Ends the call and its other leg. A leg stays known until its OnTerminated is delivered,
+        /// as a call does until the far end has answered its BYE.
         /// </summary>
         private void End(Call call, int code)
         {
             foreach (Call leg in new[] { call, call.Peer })
             {
-                if (leg == null || !calls.Remove(leg.Id)) continue;
+                if (leg == null || leg.Ended) continue;
+                leg.Ended = true;
                 lock (calls) StopWave(leg);
                 StopRecording(leg);
-                Raise(sink => sink.OnTerminated(leg.Id, leg.RemoteUri, leg.Contact, code, Reason(code)));
+                Raise(sink => sink.OnTerminated(leg.Id, leg.RemoteUri, leg.Contact, code, Reason(code)), SynchronizationContext.Current, () =>
+                {
+                    lock (calls) calls.Remove(leg.Id);
+                });
             }
         }
 

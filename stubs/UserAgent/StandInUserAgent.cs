@@ -101,7 +101,9 @@ namespace selvorix.StandIn
         /// </summary>
         public void Shutdown()
         {
-            foreach (Call call in calls.Values.ToList()) End(call, 200);
+            List<Call> all;
+            lock (calls) all = calls.Values.ToList();
+            foreach (Call call in all) End(call, 200);
             registered = null;
             foreach (Socket socket in transports) socket.Close();
             transports.Clear();
@@ -150,13 +152,18 @@ namespace selvorix.StandIn
 
         /// <summary>
         /// Posts the event to the sinks advised now, on the caller's SynchronizationContext, so it
-        /// arrives after the call returns; where there is none, on the thread pool in order.
+        /// arrives after the call returns; where there is none, on the thread pool in order. What
+        /// comes first runs there too, just before the sinks are called.
         /// </summary>
-        private void Raise(Action<_IUserAgentEvents> callback, SynchronizationContext context)
+        private void Raise(Action<_IUserAgentEvents> callback, SynchronizationContext context, Action first = null)
         {
             _IUserAgentEvents[] to;
             lock (sinks) to = sinks.Values.ToArray();
-            SendOrPostCallback run = state => { foreach (_IUserAgentEvents sink in to) callback(sink); };
+            SendOrPostCallback run = state =>
+            {
+                if (first != null) first();
+                foreach (_IUserAgentEvents sink in to) callback(sink);
+            };
             if (context != null) context.Post(run, null);
             else lock (sinks) eventQueue = eventQueue.ContinueWith(task => run(null));
         }
