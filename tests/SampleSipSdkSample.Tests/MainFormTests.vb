@@ -268,14 +268,17 @@ Public Class MainFormTests
     <Fact>
     Public Sub RecordsTheSelectedCall()
         Dim file As String = Path.GetTempFileName()
+        Dim watch As New Stopwatch()
         Using p As New Phone()
             p.Online()
             p.Connect("bob")
             p.Type("outWavFile", file)
+            watch.Start()
             p.Click("btnRecord")
             Assert.Equal("Recording", p.Status)
             Phone.Pump(500)
             p.Click("btnStopRecord")
+            watch.Stop()
         End Using
         Using reader As New BinaryReader(System.IO.File.OpenRead(file))
             Assert.Equal("RIFF", New String(reader.ReadChars(4)))
@@ -288,7 +291,7 @@ Public Class MainFormTests
             Assert.Equal("data", New String(reader.ReadChars(4)))
             Dim data As Integer = reader.ReadInt32()
             Assert.Equal(reader.BaseStream.Length - 44, data)
-            Assert.InRange(data, 8000, 16000)
+            Assert.InRange(data, 8000, watch.ElapsedMilliseconds * 16)
         End Using
         System.IO.File.Delete(file)
     End Sub

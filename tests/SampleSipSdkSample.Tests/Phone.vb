@@ -147,13 +147,14 @@ Friend Class Phone
         AddHandler timer.Tick,
             Sub()
                 Dim window As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Text = title AndAlso f.Visible)
-                If window Is Nothing Then Return
+                Dim target As Button = If(window Is Nothing OrElse seen.Shown, Nothing, FindIn(Of Button)(window, Function(b) b.Text.Replace("&", "") = button))
+                If target Is Nothing Then Return
                 timer.Dispose()
                 seen.Shown = True
                 Dim text As FieldInfo = window.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
                 If text IsNot Nothing Then seen.Message = CStr(text.GetValue(window))
                 If fill IsNot Nothing Then fill(window)
-                FindIn(Of Button)(window, Function(b) b.Text.Replace("&", "") = button).PerformClick()
+                target.PerformClick()
             End Sub
         timer.Start()
         Return seen
