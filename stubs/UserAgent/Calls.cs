@@ -185,7 +185,7 @@ namespace selvorix.StandIn
         public void StopWave(int callId)
         {
             GetWave(callId);
-            lock (calls) StopWave(calls[callId]);
+            lock (calls) StopWave(Get(callId));
         }
 
         public void StartRecording(int callId, string file)
