@@ -434,6 +434,8 @@ Public Class MainForm
                 ' Text that is not an integer makes toInt raise an exception that is not a
                 ' COMException, so the handler below does not catch it.
                 Me.proxy.AddTransport(transport, toInt(Me.sipPort.Text))
+                ' From here on the SDK holds the port, so a failure below must shut it down.
+                Me.initialized = True
                 ' The RTP port is searched between 3000 and 7000. Startup then receives the
                 ' port that is found here, together with the SIP transport that was registered
                 ' just above.
@@ -469,9 +471,6 @@ Public Class MainForm
                 ' of 0 to 100.
                 Me.microphoneVolume.Value = CType(Me.proxy.VoiceSettings.MicVolume, Integer)
                 Me.speakerVolume.Value = CType(Me.proxy.VoiceSettings.SpkVolume, Integer)
-                ' The flag is set only after every step succeeds. After any failure btnOnline
-                ' keeps calling startup rather than shutdown.
-                Me.initialized = True
             Catch ex As COMException
                 Me.shutdown()
                 Me.showError(ex)

@@ -38,6 +38,22 @@ Public Class MainFormTests
                 Assert.Equal("port " & port & " is in use", box.Message)
                 Assert.Equal("&Online", p.Box(Of Button)("btnOnline").Text)
             End Using
+
+            ' Every other RTP port taken: a failure after the SIP port is bound lets it go again.
+            Dim rtp As New List(Of UdpClient)
+            For i As Integer = 3001 To 6999 Step 2
+                Try
+                    rtp.Add(New UdpClient(New IPEndPoint(IPAddress.Loopback, i)))
+                Catch ex As SocketException
+                End Try
+            Next
+            Dim noRtp As Prompt = Phone.Answer("FindPort failed", "OK")
+            p.Click("btnOnline")
+            rtp.ForEach(Sub(c) c.Close())
+            Assert.Equal("no 2 free Rtp ports between 3000 and 7000", noRtp.Message)
+            Call New UdpClient(New IPEndPoint(IPAddress.Loopback, port)).Close()
+            p.Click("btnOnline")
+            Assert.Equal("Created", p.Status)
         End Using
     End Sub
 
