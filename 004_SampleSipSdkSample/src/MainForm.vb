@@ -94,8 +94,8 @@ Public Class MainForm
     Private Sub btnDial_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnDial.Click
         Try
             Dim uri As String = createUri(Me.remoteUri.Text)
-            ' The returned id becomes the row key. The contact column stays empty until
-            ' OnConnected rewrites the row.
+            ' The returned id becomes the row key. The row shows the remote ID until
+            ' OnConnected rewrites it with the contact.
             Dim line_id As Integer = Me.proxy.CallMaker.Invite(uri)
             updateLine(line_id, Me.remoteUri.Text, "", "Dialing...")
         Catch ex As COMException
@@ -510,7 +510,7 @@ Public Class MainForm
         ' The row Name is the call id as text. removeLine finds rows by it, and toInt turns it
         ' back into the id for every SDK call.
         item.Name = callId.ToString
-        item.Text = contact
+        item.Text = If(contact = "", remoteUri, contact)
         item.SubItems.Add(status)
         Me.callsList.Items.Add(item)
     End Sub

@@ -80,8 +80,8 @@ Public Class MainFormTests
         Using p As New Phone()
             p.Online()
             p.Dial("bob")
-            Assert.Equal({"|Dialing..."}, p.Rows())
-            Phone.PumpUntil(Function() p.Rows()(0) <> "|Dialing...")
+            Assert.Equal({"bob|Dialing..."}, p.Rows())
+            Phone.PumpUntil(Function() p.Rows()(0) <> "bob|Dialing...")
             Assert.Equal({"sip:bob@localhost|Connected"}, p.Rows())
 
             Dim box As Prompt = Phone.Answer("Invite failed", "OK")
