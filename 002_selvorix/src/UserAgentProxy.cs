@@ -270,52 +270,50 @@ namespace selvorix {
 		/// the UI thread.
 		/// </summary>
 		private void doTypingIndication(string fromUri, string toUri, string contact, bool isTyping){
-			// The field is read twice, so a remove on another thread between the null check and
-			// the call can make the call hit null. Copying it to a local first avoids that.
-			if (null != typingIndicationHandlers) typingIndicationHandlers(fromUri, toUri, contact, isTyping);
+			typingIndicationHandlers?.Invoke(fromUri, toUri, contact, isTyping);
 		}
 
 		private void doMessageFailed(string toUri, string body, int status, string reason){
-			if (null != messageFailedHandlers) messageFailedHandlers(toUri, body, status, reason);
+			messageFailedHandlers?.Invoke(toUri, body, status, reason);
 		}
 
 		private void doMessageSent(string toUri, string body){
-			if (null != messageSentHandlers) messageSentHandlers(toUri, body);
+			messageSentHandlers?.Invoke(toUri, body);
 		}
 
 		private void doMessageReceived(string fromUri, string toUri, string contact, string mimeType, string body){
-			if (null != messageReceivedHandlers) messageReceivedHandlers(fromUri, toUri, contact, mimeType, body);
+			messageReceivedHandlers?.Invoke(fromUri, toUri, contact, mimeType, body);
 		}
 
 		private void doRegistrationFailed(int code, string reason){
-			if (null != registrationFailedHandlers) registrationFailedHandlers(code, reason);
+			registrationFailedHandlers?.Invoke(code, reason);
 		}
 
 		/// <summary>
 		/// With no subscribers, the event is silently dropped.
 		/// </summary>
 		private void doRegistered(){
-			if (null != registeredHandlers) registeredHandlers();
+			registeredHandlers?.Invoke();
 		}
 
 		private void doUnregistered(){
-			if (null != unregisteredHandlers) unregisteredHandlers();
+			unregisteredHandlers?.Invoke();
 		}
 
 		private void doDtmf(int callId, string remoteUri, string contact, string dtmf){
-			if (null != dtmfHandlers) dtmfHandlers(callId, remoteUri, contact, dtmf);
+			dtmfHandlers?.Invoke(callId, remoteUri, contact, dtmf);
 		}
 
 		private void doTerminated(int callId, string remoteUri, string contact, int code, string statusText){
-			if (null != terminatedHandlers) terminatedHandlers(callId, remoteUri, contact, code, statusText);
+			terminatedHandlers?.Invoke(callId, remoteUri, contact, code, statusText);
 		}
 
 		private void doConnected(int callId, string remoteUri, string contact){
-			if (null != connectedHandlers) connectedHandlers(callId, remoteUri, contact);
+			connectedHandlers?.Invoke(callId, remoteUri, contact);
 		}
 
 		private void doIncomingCall(int callId, string remoteUri, string contact){
-			if (null != incomingCallHandlers) incomingCallHandlers(callId, remoteUri, contact);
+			incomingCallHandlers?.Invoke(callId, remoteUri, contact);
 		}
 
 		/// <summary>
@@ -323,26 +321,26 @@ namespace selvorix {
 		/// code that binds this method to fireIncomingCallRingingStart must use this exact name.
 		/// </summary>
 		private void doIncomingRingingCallStart(int callId, string remoteUri, string contact){
-			if (null != incomingCallRingingStartHandlers) incomingCallRingingStartHandlers(callId, remoteUri, contact);
+			incomingCallRingingStartHandlers?.Invoke(callId, remoteUri, contact);
 		}
 
 		private void doIncomingRingingCallStop(int callId, string remoteUri, string contact){
-			if (null != incomingCallRingingStopHandlers) incomingCallRingingStopHandlers(callId, remoteUri, contact);
+			incomingCallRingingStopHandlers?.Invoke(callId, remoteUri, contact);
 		}
 
 		private void doRxRequest(string remoteHost, int remotePort, string message){
-			if (null != rxRequestHandlers) rxRequestHandlers(remoteHost, remotePort, message);
+			rxRequestHandlers?.Invoke(remoteHost, remotePort, message);
 		}
 
 		private void doRxResponse(string remoteHost, int remotePort, string message){
-			if(null != rxResponseHandlers) rxResponseHandlers(remoteHost, remotePort, message);
+			rxResponseHandlers?.Invoke(remoteHost, remotePort, message);
 		}
 
 		private void doTxRequest(string remoteHost, int remotePort, string message){
-			if (null != txRequestHandlers) txRequestHandlers(remoteHost, remotePort, message);
+			txRequestHandlers?.Invoke(remoteHost, remotePort, message);
 		}
 		private void doTxResponse(string remoteHost, int remotePort, string message){
-			if (null != txResponseHandlers) txResponseHandlers(remoteHost, remotePort, message);
+			txResponseHandlers?.Invoke(remoteHost, remotePort, message);
 		}
 
 		#endregion
