@@ -432,7 +432,7 @@ Public Class MainForm
             Try
                 Dim transport As Integer = getTransport()
                 ' Text that is not an integer makes toInt raise an exception that is not a
-                ' COMException, so the handler below does not catch it.
+                ' COMException, so the second handler below shows its message.
                 Me.proxy.AddTransport(transport, toInt(Me.sipPort.Text))
                 ' From here on the SDK holds the port, so a failure below must shut it down.
                 Me.initialized = True
@@ -474,6 +474,9 @@ Public Class MainForm
             Catch ex As COMException
                 Me.shutdown()
                 Me.showError(ex)
+            Catch ex As Exception
+                Me.shutdown()
+                MessageBox.Show(ex.Message, "Online error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
         End If
     End Sub

@@ -31,6 +31,13 @@ Public Class MainFormTests
             Assert.Equal("Destroyed", p.Status)
             Assert.Equal("&Online", p.Box(Of Button)("btnOnline").Text)
 
+            p.Type("sipPort", "abc")
+            Dim notPort As Prompt = Phone.Answer("Online error", "OK")
+            p.Click("btnOnline")
+            Assert.Contains("abc", notPort.Message)
+            Assert.Equal("&Online", p.Box(Of Button)("btnOnline").Text)
+            p.Type("sipPort", port.ToString())
+
             p.Box(Of ComboBox)("transport").SelectedIndex = 0
             Using taken As New UdpClient(New IPEndPoint(IPAddress.Loopback, port))
                 Dim box As Prompt = Phone.Answer("AddTransport failed", "OK")
