@@ -81,8 +81,8 @@ namespace selvorix {
 			fireTerminated = doTerminated;
 			fireConnected = doConnected;
 			fireIncomingCall = doIncomingCall;
-			fireIncomingCallRingingStart = doIncomingRingingCallStart;
-			fireIncomingCallRingingStop = doIncomingRingingCallStop;
+			fireIncomingCallRingingStart = doIncomingCallRingingStart;
+			fireIncomingCallRingingStop = doIncomingCallRingingStop;
 			fireRxRequest = doRxRequest;
 			fireRxResponse = doRxResponse;
 			fireTxRequest = doTxRequest;
@@ -316,15 +316,11 @@ namespace selvorix {
 			incomingCallHandlers?.Invoke(callId, remoteUri, contact);
 		}
 
-		/// <summary>
-		/// The name order differs from the event (RingingCallStart against CallRingingStart); any
-		/// code that binds this method to fireIncomingCallRingingStart must use this exact name.
-		/// </summary>
-		private void doIncomingRingingCallStart(int callId, string remoteUri, string contact){
+		private void doIncomingCallRingingStart(int callId, string remoteUri, string contact){
 			incomingCallRingingStartHandlers?.Invoke(callId, remoteUri, contact);
 		}
 
-		private void doIncomingRingingCallStop(int callId, string remoteUri, string contact){
+		private void doIncomingCallRingingStop(int callId, string remoteUri, string contact){
 			incomingCallRingingStopHandlers?.Invoke(callId, remoteUri, contact);
 		}
 
