@@ -89,11 +89,11 @@ namespace selvorix
         /// Arguments go to the handler unchanged and in the same order, so a handler's parameter
         /// list must match this interface method exactly.
         /// </summary>
-        public void OnRegistrationFailed(int a, string b)
+        public void OnRegistrationFailed(int code, string reason)
         {
             if ((m_OnRegistrationFailedDelegate != null))
             {
-                m_OnRegistrationFailedDelegate(a, b);
+                m_OnRegistrationFailedDelegate(code, reason);
                 return;
             }
         }
@@ -105,11 +105,11 @@ namespace selvorix
                 return;
             }
         }
-        public void OnMessageSent(string a, string b)
+        public void OnMessageSent(string toUri, string body)
         {
             if ((m_OnMessageSentDelegate != null))
             {
-                m_OnMessageSentDelegate(a, b);
+                m_OnMessageSentDelegate(toUri, body);
                 return;
             }
         }
@@ -118,11 +118,11 @@ namespace selvorix
         /// them would hand the handler mismatched values without a compile error wherever adjacent
         /// types are the same.
         /// </summary>
-        public void OnMessageFailed(string a, string b, int c, string d)
+        public void OnMessageFailed(string toUri, string body, int status, string reason)
         {
             if ((m_OnMessageFailedDelegate != null))
             {
-                m_OnMessageFailedDelegate(a, b, c, d);
+                m_OnMessageFailedDelegate(toUri, body, status, reason);
                 return;
             }
         }
@@ -130,30 +130,30 @@ namespace selvorix
         /// All five arguments are strings, so swapping any two still compiles and only shows up as
         /// wrong values at run time.
         /// </summary>
-        public void OnMessageReceived(string a, string b, string c, string d, string e)
+        public void OnMessageReceived(string fromUri, string toUri, string contact, string mimeType, string body)
         {
             if ((m_OnMessageReceivedDelegate != null))
             {
-                m_OnMessageReceivedDelegate(a, b, c, d, e);
+                m_OnMessageReceivedDelegate(fromUri, toUri, contact, mimeType, body);
                 return;
             }
         }
         /// <summary>
         /// The trailing bool is passed through as received; nothing here checks or changes it.
         /// </summary>
-        public void OnTypingIndication(string a, string b, string c, bool d)
+        public void OnTypingIndication(string fromUri, string toUri, string contact, bool isTyping)
         {
             if ((m_OnTypingIndicationDelegate != null))
             {
-                m_OnTypingIndicationDelegate(a, b, c, d);
+                m_OnTypingIndicationDelegate(fromUri, toUri, contact, isTyping);
                 return;
             }
         }
-        public void OnConnected(int a, string b, string c)
+        public void OnConnected(int callId, string remoteUri, string contact)
         {
             if ((m_OnConnectedDelegate != null))
             {
-                m_OnConnectedDelegate(a, b, c);
+                m_OnConnectedDelegate(callId, remoteUri, contact);
                 return;
             }
         }
@@ -161,43 +161,43 @@ namespace selvorix
         /// Two ints and three strings are interleaved here; keep their positions matching the
         /// delegate's signature.
         /// </summary>
-        public void OnTerminated(int a, string b, string c, int d, string e)
+        public void OnTerminated(int callId, string remoteUri, string contact, int code, string statusText)
         {
             if ((m_OnTerminatedDelegate != null))
             {
-                m_OnTerminatedDelegate(a, b, c, d, e);
+                m_OnTerminatedDelegate(callId, remoteUri, contact, code, statusText);
                 return;
             }
         }
-        public void OnIncomingCall(int a, string b, string c, string d)
+        public void OnIncomingCall(int callId, string remoteUri, string toUri, string contact)
         {
             if ((m_OnIncomingCallDelegate != null))
             {
-                m_OnIncomingCallDelegate(a, b, c, d);
+                m_OnIncomingCallDelegate(callId, remoteUri, toUri, contact);
                 return;
             }
         }
-        public void OnIncomingCallRingingStart(int a, string b, string c)
+        public void OnIncomingCallRingingStart(int callId, string remoteUri, string contact)
         {
             if ((m_OnIncomingCallRingingStartDelegate != null))
             {
-                m_OnIncomingCallRingingStartDelegate(a, b, c);
+                m_OnIncomingCallRingingStartDelegate(callId, remoteUri, contact);
                 return;
             }
         }
-        public void OnIncomingCallRingingStop(int a, string b, string c)
+        public void OnIncomingCallRingingStop(int callId, string remoteUri, string contact)
         {
             if ((m_OnIncomingCallRingingStopDelegate != null))
             {
-                m_OnIncomingCallRingingStopDelegate(a, b, c);
+                m_OnIncomingCallRingingStopDelegate(callId, remoteUri, contact);
                 return;
             }
         }
-        public void OnDtmf(int a, string b, string c, string d)
+        public void OnDtmf(int callId, string remoteUri, string contact, string dtmf)
         {
             if ((m_OnDtmfDelegate != null))
             {
-                m_OnDtmfDelegate(a, b, c, d);
+                m_OnDtmfDelegate(callId, remoteUri, contact, dtmf);
                 return;
             }
         }
@@ -205,11 +205,11 @@ namespace selvorix
         /// Both leading ints are forwarded as given, so a transfer handler sees exactly the values
         /// the component supplied.
         /// </summary>
-        public void OnCallTransferStatus(int a, int b, string c)
+        public void OnCallTransferStatus(int callId, int statusCode, string statusText)
         {
             if ((m_OnCallTransferStatusDelegate != null))
             {
-                m_OnCallTransferStatusDelegate(a, b, c);
+                m_OnCallTransferStatusDelegate(callId, statusCode, statusText);
                 return;
             }
         }
@@ -217,19 +217,19 @@ namespace selvorix
         /// The single int is passed on unchanged; a handler receives it even when it is zero or
         /// negative.
         /// </summary>
-        public void OnPlayWaveDone(int a)
+        public void OnPlayWaveDone(int callId)
         {
             if ((m_OnPlayWaveDoneDelegate != null))
             {
-                m_OnPlayWaveDoneDelegate(a);
+                m_OnPlayWaveDoneDelegate(callId);
                 return;
             }
         }
-        public void OnVoiceMailMsg(int a)
+        public void OnVoiceMailMsg(int callId)
         {
             if ((m_OnVoiceMailMsgDelegate != null))
             {
-                m_OnVoiceMailMsgDelegate(a);
+                m_OnVoiceMailMsgDelegate(callId);
                 return;
             }
         }
@@ -238,35 +238,35 @@ namespace selvorix
         /// one signature: string, int, string. Their delegates are still separate fields, so each
         /// must be registered on its own.
         /// </summary>
-        public void OnRxRequest(string a, int b, string c)
+        public void OnRxRequest(string remoteHost, int remotePort, string message)
         {
             if ((m_OnRxRequestDelegate != null))
             {
-                m_OnRxRequestDelegate(a, b, c);
+                m_OnRxRequestDelegate(remoteHost, remotePort, message);
                 return;
             }
         }
-        public void OnRxResponse(string a, int b, string c)
+        public void OnRxResponse(string remoteHost, int remotePort, string message)
         {
             if ((m_OnRxResponseDelegate != null))
             {
-                m_OnRxResponseDelegate(a, b, c);
+                m_OnRxResponseDelegate(remoteHost, remotePort, message);
                 return;
             }
         }
-        public void OnTxRequest(string a, int b, string c)
+        public void OnTxRequest(string remoteHost, int remotePort, string message)
         {
             if ((m_OnTxRequestDelegate != null))
             {
-                m_OnTxRequestDelegate(a, b, c);
+                m_OnTxRequestDelegate(remoteHost, remotePort, message);
                 return;
             }
         }
-        public void OnTxResponse(string a, int b, string c)
+        public void OnTxResponse(string remoteHost, int remotePort, string message)
         {
             if ((m_OnTxResponseDelegate != null))
             {
-                m_OnTxResponseDelegate(a, b, c);
+                m_OnTxResponseDelegate(remoteHost, remotePort, message);
                 return;
             }
         }
@@ -274,19 +274,19 @@ namespace selvorix
         /// Hold and media activation each forward an int together with a bool flag, with no
         /// filtering of repeated notifications.
         /// </summary>
-        public void OnHold(int a, bool b)
+        public void OnHold(int callId, bool byRemote)
         {
             if ((m_OnHoldDelegate != null))
             {
-                m_OnHoldDelegate(a, b);
+                m_OnHoldDelegate(callId, byRemote);
                 return;
             }
         }
-        public void OnMediaActivation(int a, bool b)
+        public void OnMediaActivation(int callId, bool active)
         {
             if ((m_OnMediaActivationDelegate != null))
             {
-                m_OnMediaActivationDelegate(a, b);
+                m_OnMediaActivationDelegate(callId, active);
                 return;
             }
         }
