@@ -8,8 +8,8 @@ Partial Public Class CodecsForm
 	Private Sub btnSetPriority_Click(ByVal sender As Object, ByVal e As EventArgs)
 		' MultiSelect is off, so this runs at most once, and does nothing when no row is selected.
 		For Each item As ListViewItem In codecsList.SelectedItems
-			Dim setupForm As DialogResult = New SetupCodecForm(item.Text, session).ShowDialog(Me)
-			If setupForm = DialogResult.OK Then
+			Dim result As DialogResult = New SetupCodecForm(item.Text, session).ShowDialog(Me)
+			If result = DialogResult.OK Then
 				updateView()
 			End If
 		Next item

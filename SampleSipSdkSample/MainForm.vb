@@ -546,7 +546,7 @@ Public Class MainForm
         Me.statusToolStripLabel.Text = status
     End Sub
 
-    Private Sub AxUserAgent1_OnRegistered(ByVal sender As Object, ByVal e As EventArgs) Handles proxy.OnRegistered
+    Private Sub proxy_OnRegistered(ByVal sender As Object, ByVal e As EventArgs) Handles proxy.OnRegistered
         updateStatus("Registered")
     End Sub
 
@@ -555,7 +555,7 @@ Public Class MainForm
     End Sub
 
     Private Sub proxy_OnMessageReceived(ByVal sender As System.Object, ByVal e As Axselvorix._IUserAgentEvents_OnMessageReceivedEvent) Handles proxy.OnMessageReceived
-        PagerForm.show3(Me.proxy, e.fromUri, e.body, "Received")
+        PagerForm.Show(Me.proxy, e.fromUri, e.body, "Received")
     End Sub
 
     Private Sub proxy_OnUnregistered(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles proxy.OnUnregistered
@@ -572,7 +572,7 @@ Public Class MainForm
     End Sub
 
     Private Sub proxy_OnDtmf(ByVal sender As System.Object, ByVal e As Axselvorix._IUserAgentEvents_OnDtmfEvent) Handles proxy.OnDtmf
-        PagerForm.show3(Me.proxy, e.remoteUri, e.dtmf, "DTMF")
+        PagerForm.Show(Me.proxy, e.remoteUri, e.dtmf, "DTMF")
     End Sub
 
     Private Sub proxy_OnIncomingCall(ByVal sender As System.Object, ByVal e As Axselvorix._IUserAgentEvents_OnIncomingCallEvent) Handles proxy.OnIncomingCall

@@ -7,7 +7,7 @@ Partial Public Class PagerForm
 
 
 	''' <summary>
-	''' Private so every instance goes through show2; registering here means a second form for the
+	''' Private so every instance goes through Show; registering here means a second form for the
 	''' same URI would make Dictionary.Add throw.
 	''' </summary>
 	Private Sub New(ByVal proxy As AxUserAgent, ByVal remoteUri As String)
@@ -58,7 +58,7 @@ Partial Public Class PagerForm
 	''' </summary>
 	Private Shared pagers As New System.Collections.Generic.Dictionary(Of String, PagerForm)()
 
-	Private Shared Function show2(ByVal proxy As AxUserAgent, ByVal remoteUri As String, ByRef created As Boolean) As PagerForm
+	Private Overloads Shared Function Show(ByVal proxy As AxUserAgent, ByVal remoteUri As String, ByRef created As Boolean) As PagerForm
 		' Get existing pager form or create one.
 
 		Dim form As PagerForm = Nothing
@@ -80,7 +80,7 @@ Partial Public Class PagerForm
 	''' <param name="remoteUri"></param>
 	Public Overloads Shared Function Show(ByVal proxy As AxUserAgent, ByVal remoteUri As String) As PagerForm
 		Dim created As Boolean
-		Return show2(proxy, remoteUri, created)
+		Return Show(proxy, remoteUri, created)
 	End Function
 	''' <summary>
 	''' Retrieves active instance of pager form for a remote URI or creates a new one.
@@ -90,9 +90,9 @@ Partial Public Class PagerForm
 	''' <param name="body"></param>
 	''' <param name="prefix"></param>
 	''' <returns></returns>
-	Public Shared Function show3(ByVal proxy As AxUserAgent, ByVal remoteUri As String, ByVal body As String, ByVal prefix As String) As PagerForm
+	Public Overloads Shared Function Show(ByVal proxy As AxUserAgent, ByVal remoteUri As String, ByVal body As String, ByVal prefix As String) As PagerForm
 		Dim created As Boolean
-		Dim pager As PagerForm = show2(proxy, remoteUri, created)
+		Dim pager As PagerForm = Show(proxy, remoteUri, created)
 		' The body is appended only to a newly created form.
 		If (created) Then
 			pager.addMessage(remoteUri, body, prefix)
