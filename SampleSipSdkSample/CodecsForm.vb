@@ -24,7 +24,7 @@ Partial Public Class CodecsForm
 			Dim isEnabled As Object
 			Dim priority As Object
 			' GetCodecs fills parallel arrays; priority(i) belongs to names(i).
-			CType(session.VoiceSettings, selvorix.IVoiceSettings).GetCodecs(name, isEnabled, priority)
+			session.VoiceSettings.GetCodecs(name, isEnabled, priority)
 			Dim names As String() = CType(name, String())
 			For i As Integer = 0 To names.Length - 1
 				Dim item As New ListViewItem()

@@ -182,9 +182,8 @@ Public Class MainForm
         Try
             For Each item As ListViewItem In Me.callsList.SelectedItems
                 Dim item_id As Integer = MainForm.toInt(item.Name)
-                ' IsWavePaused takes a call id, so it is reached through late binding on
-                ' Object. The new state is the inverse of the current one.
-                Dim state As Boolean = CObj(Me.proxy.CallMaker).get_IsWavePaused(item_id)
+                ' The new state is the inverse of the current one.
+                Dim state As Boolean = Me.proxy.CallMaker.get_IsWavePaused(item_id)
                 Me.proxy.CallMaker.PauseWave(item_id, Not state)
             Next
         Catch ex As COMException
@@ -332,9 +331,8 @@ Public Class MainForm
 
     Private Sub handleDigit(ByVal digit As String)
         Try
-            Dim items As ListView.SelectedListViewItemCollection = Me.callsList.SelectedItems
             Dim item As ListViewItem
-            For Each item In items
+            For Each item In Me.callsList.SelectedItems
                 Dim line_id As Integer = MainForm.toInt(item.Name)
                 Me.proxy.CallMaker.SendDtmf(line_id, digit)
             Next
@@ -372,9 +370,8 @@ Public Class MainForm
     Private Sub removeLine(ByVal callId As Integer)
         ' Find matches the Name key, so every row for this call id is removed. No match leaves
         ' the list unchanged.
-        Dim items As ListViewItem() = Me.callsList.Items.Find(callId.ToString, True)
         Dim item As ListViewItem
-        For Each item In items
+        For Each item In Me.callsList.Items.Find(callId.ToString, True)
             Me.callsList.Items.Remove(item)
         Next item
     End Sub
@@ -469,8 +466,8 @@ Public Class MainForm
                 Me.updateStatus("Created")
                 ' TrackBar.Value throws if the SDK reports a volume outside the designer range
                 ' of 0 to 100.
-                Me.microphoneVolume.Value = CType(Me.proxy.VoiceSettings.MicVolume, Integer)
-                Me.speakerVolume.Value = CType(Me.proxy.VoiceSettings.SpkVolume, Integer)
+                Me.microphoneVolume.Value = Me.proxy.VoiceSettings.MicVolume
+                Me.speakerVolume.Value = Me.proxy.VoiceSettings.SpkVolume
             Catch ex As COMException
                 Me.shutdown()
                 Me.showError(ex)
@@ -499,10 +496,9 @@ Public Class MainForm
     End Sub
 
     Friend Shared Function toInt(ByVal [text] As String) As Integer
-        Dim i As Integer = 0
         ' Int32Converter parses the string. item.Name is always written with callId.ToString,
         ' so row keys convert back to the same id.
-        Return CType(TypeDescriptor.GetConverter(i).ConvertFrom([text]), Integer)
+        Return CType(TypeDescriptor.GetConverter(GetType(Integer)).ConvertFrom([text]), Integer)
     End Function
 
     Private Sub updateLine(ByVal callId As Integer, ByVal remoteUri As String, ByVal contact As String, ByVal status As String)

@@ -28,9 +28,7 @@ Partial Public Class PagerForm
 	Private Sub addMessage(ByVal remoteUri As String, ByVal body As String, ByVal prefix As String)
 		' Text for any other remote URI is dropped, so each window shows only its own contact.
 		If Me.remoteUri = remoteUri Then
-			Dim now As Date = Date.Now
-			Dim msg As String = String.Concat(now.ToLocalTime(), " ", prefix, " : ", remoteUri, vbCrLf) & body & vbCrLf
-			Me.messages.Text &= (msg)
+			Me.messages.Text &= String.Concat(Date.Now, " ", prefix, " : ", remoteUri, vbCrLf) & body & vbCrLf
 		End If
 	End Sub
 

@@ -28,8 +28,7 @@ Partial Public Class SetupCodecForm
 		' priority
 		'
 		Me.priority.Location = New System.Drawing.Point(59, 12)
-		Dim test As Integer() = {255, 0, 0, 0}
-		Me.priority.Maximum = CType(New System.Decimal(test), System.Decimal)
+		Me.priority.Maximum = New System.Decimal(New Integer() {255, 0, 0, 0})
 		Me.priority.Name = "priority"
 		Me.priority.Size = New System.Drawing.Size(120, 20)
 		Me.priority.TabIndex = 1

@@ -13,8 +13,7 @@ Partial Public Class SetupCodecForm
 	Private Sub btnOk_Click(ByVal sender As Object, ByVal e As System.EventArgs)
 		Try
 			' The designer limits priority to 0 through 255, so the conversion fits.
-			Dim priority As Integer = Convert.ToInt32(Me.priority.Value)
-			session.VoiceSettings.SetCodecPriority(Me.Text, priority)
+			session.VoiceSettings.SetCodecPriority(Me.Text, Convert.ToInt32(Me.priority.Value))
 		Catch ex As System.Runtime.InteropServices.COMException
 			MessageBox.Show(session.LastError, ex.Message, MessageBoxButtons.OK, MessageBoxIcon.Error)
 			' Overrides the OK button's result so the caller sees the failure.
